@@ -23,7 +23,7 @@ Public Class Request
             Comm.CommandType = System.Data.CommandType.StoredProcedure
 
             'Establecemos la conexión que requieremos 
-            Comm.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
 
             Comm.Parameters.AddWithValue("@SERV_NOMBRE", strNombre_serv)
             Comm.Parameters.AddWithValue("@SERV_OBSRV", strDescrp_serv)
@@ -56,7 +56,7 @@ Public Class Request
         Try
             Comm_Result.CommandType = System.Data.CommandType.StoredProcedure
             Comm_Result.Parameters.AddWithValue("@ALIADO", idAliado)
-            Comm_Result.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm_Result.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
             Comm_Result.Connection.Open()
             Comm_Result.ExecuteNonQuery()
             Dim da = New SqlDataAdapter(Comm_Result)
@@ -76,7 +76,7 @@ Public Class Request
         Try
             Comm_Result.CommandType = System.Data.CommandType.StoredProcedure
             Comm_Result.Parameters.AddWithValue("@ALIADO", idAliado)
-            Comm_Result.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm_Result.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
             Comm_Result.Connection.Open()
             Comm_Result.ExecuteNonQuery()
             Dim da = New SqlDataAdapter(Comm_Result)
@@ -107,7 +107,7 @@ Public Class Request
             Comm.CommandType = System.Data.CommandType.StoredProcedure
 
             'Establecemos la conexión que requieremos 
-            Comm.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
 
             Comm.Parameters.AddWithValue("@ID_SERVICIO", idServicio)
             Comm.Parameters.AddWithValue("@ID_ALIADO", idAliado)
@@ -151,7 +151,7 @@ Public Class Request
             Comm_Result.Parameters.AddWithValue("@ALIADO", idAliado)
             Comm_Result.Parameters.AddWithValue("@SERVICIOS", bitServicios)
             Comm_Result.Parameters.AddWithValue("@SERVICIO_PAX", bitServxPax)
-            Comm_Result.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm_Result.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
             Comm_Result.Connection.Open()
             Comm_Result.ExecuteNonQuery()
             Dim da = New SqlDataAdapter(Comm_Result)
@@ -185,7 +185,7 @@ Public Class Request
             Comm.CommandType = System.Data.CommandType.StoredProcedure
 
             'Establecemos la conexión que requieremos 
-            Comm.Connection = New SqlConnection("Data Source=sqlserver.example;Initial Catalog=ElraVexs;User ID=app_user;Password=<password>")
+            Comm.Connection = New SqlConnection(ConfigurationManager.ConnectionStrings("ElraVexs").ConnectionString)
 
             Comm.Parameters.AddWithValue("@ID_SERVXALDO", idServicioxAliado)
             Comm.Parameters.AddWithValue("@PAX", Pax)

@@ -20,7 +20,7 @@ Partial Public Class index
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ctrHeaderLansatixID As Global.ElraVex.ctr_headerLansatix
+    Protected WithEvents ctrHeaderLansatixID As Global.ElraVex.ctr_headerProv
 
     '''<summary>
     '''ctrFooterLansatixID control.
@@ -29,5 +29,5 @@ Partial Public Class index
     '''Auto-generated field.
     '''To modify move field declaration from designer file to code-behind file.
     '''</remarks>
-    Protected WithEvents ctrFooterLansatixID As Global.ElraVex.ctr_footerLansatix
+    Protected WithEvents ctrFooterLansatixID As Global.ElraVex.ctr_footerProv
 End Class

@@ -20,7 +20,7 @@ Partial Public Class index1
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents ctr_headerID As Global.ElraVex.ctr_header
+    Protected WithEvents ctr_headerID As Global.ElraVex.ctr_headerProv
     
     '''<summary>
     '''Control li_servAldoID.
@@ -290,5 +290,5 @@ Partial Public Class index1
     '''Campo generado automáticamente.
     '''Para modificarlo, mueva la declaración del campo del archivo del diseñador al archivo de código subyacente.
     '''</remarks>
-    Protected WithEvents ctr_footerID As Global.ElraVex.ctr_footer
+    Protected WithEvents ctr_footerID As Global.ElraVex.ctr_footerProv
 End Class
