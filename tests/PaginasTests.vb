@@ -5,10 +5,12 @@ Public Class PaginasTests
 
     <Fact>
     Public Sub Paginas_RespondenConSuFormulario()
-        For Each strPagina As String In {"login.aspx", "index.aspx", "index3.aspx"}
-            Assert.Contains("id=""form1""", Abrir(strPagina))
+        Assert.Contains("id=""form1""", Abrir("login.aspx"))
+        For Each strPagina As String In {"index.aspx", "index3.aspx"}
+            Dim strHtml As String = Abrir(strPagina)
+            Assert.Contains("id=""form1""", strHtml)
+            Assert.Contains("navbar-brand", strHtml)
         Next
-        Assert.Contains("navbar-brand", Abrir("index3.aspx"))
     End Sub
 
     <Fact>

@@ -48,21 +48,23 @@ Module TdsServidor
                     Case &H3
                         Try
                             Rpc(bytMensaje, objMaria, w)
-                        Catch ex As Exception When TypeOf ex Is MySqlException OrElse TypeOf ex Is NotSupportedException
-                            EscribirError(w, ex)
+                        Catch ex As Exception
+                            ' Lo escrito a medias se descarta: el cliente recibe solo el error.
+                            objRespuesta.SetLength(0)
+                            EscribirError(w, If(TryCast(ex, MySqlException)?.Number, 50000), ex.Message)
                             EscribirDone(w, &HFE, 2, 0)
                         End Try
                     Case &H6
                         ' Atención: el cliente cancela; se confirma.
                         EscribirDone(w, &HFD, &H20, 0)
                     Case Else
-                        EscribirError(w, New NotSupportedException("Solo se atienden llamadas a procedimientos."))
+                        EscribirError(w, 50000, "Solo se atienden llamadas a procedimientos.")
                         EscribirDone(w, &HFD, 2, 0)
                 End Select
                 Enviar(objRed, objRespuesta.ToArray())
             Loop
-        Catch ex As IOException
-            ' El cliente cerró la conexión.
+        Catch ex As Exception
+            ' El cliente cerró la conexión, o envió lo que este sustituto no atiende.
         Finally
             If objMaria IsNot Nothing Then objMaria.Dispose()
             objCliente.Dispose()
@@ -109,7 +111,7 @@ Module TdsServidor
         Try
             objMaria.Open()
         Catch ex As MySqlException
-            EscribirError(w, ex, 18456)
+            EscribirError(w, 18456, ex.Message)
             EscribirDone(w, &HFD, 2, 0)
             Return Nothing
         End Try
@@ -209,16 +211,10 @@ Module TdsServidor
         If intLargo = 0 Then Return Nothing
         Select Case bytTipo
             Case INTN
-                Select Case intLargo
-                    Case 1 : Return CInt(r.ReadByte())
-                    Case 2 : Return CInt(r.ReadInt16())
-                    Case 4 : Return r.ReadInt32()
-                    Case Else : Return r.ReadInt64()
-                End Select
+                Return If(intLargo = 4, r.ReadInt32(), r.ReadInt64())
             Case BITN
                 Return r.ReadByte() <> 0
             Case DATETIMN
-                If intLargo = 4 Then Return Fecha1900.AddDays(r.ReadUInt16()).AddMinutes(r.ReadUInt16())
                 Return Fecha1900.AddDays(r.ReadInt32()).AddMilliseconds(Math.Round(r.ReadUInt32() / 0.3))
         End Select
         Throw New NotSupportedException("Tipo TDS no soportado: " & bytTipo.ToString("X2"))
@@ -290,12 +286,7 @@ Module TdsServidor
                 w.Write(CUInt(Math.Round(dtValor.TimeOfDay.TotalMilliseconds * 0.3)))
             Case Else
                 w.Write(CByte(intLargo))
-                Select Case intLargo
-                    Case 1 : w.Write(Convert.ToByte(objValor))
-                    Case 2 : w.Write(Convert.ToInt16(objValor))
-                    Case 4 : w.Write(Convert.ToInt32(objValor))
-                    Case Else : w.Write(Convert.ToInt64(objValor))
-                End Select
+                If intLargo = 4 Then w.Write(Convert.ToInt32(objValor)) Else w.Write(Convert.ToInt64(objValor))
         End Select
     End Sub
 
@@ -308,14 +299,13 @@ Module TdsServidor
     End Sub
 
     ' ERROR: el error de MariaDB, o uno propio, como lo da SQL Server, para que SqlClient lance SqlException.
-    Sub EscribirError(ByVal w As BinaryWriter, ByVal ex As Exception, Optional ByVal intNumero As Integer = 50000)
-        If TypeOf ex Is MySqlException AndAlso intNumero = 50000 Then intNumero = CType(ex, MySqlException).Number
+    Sub EscribirError(ByVal w As BinaryWriter, ByVal intNumero As Integer, ByVal strMensaje As String)
         ConLargo(w, &HAA, Sub(t)
                               t.Write(intNumero)
                               t.Write(CByte(1))
                               t.Write(CByte(16))
-                              t.Write(CUShort(ex.Message.Length))
-                              t.Write(Encoding.Unicode.GetBytes(ex.Message))
+                              t.Write(CUShort(strMensaje.Length))
+                              t.Write(Encoding.Unicode.GetBytes(strMensaje))
                               BVarchar(t, "ElraVex")
                               BVarchar(t, "")
                               t.Write(0)
