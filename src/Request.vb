@@ -196,12 +196,12 @@ Public Class Request
             Comm.Parameters.AddWithValue("@TKT", strTkt)
             Comm.Parameters.AddWithValue("@NOTA", strNota)
             Comm.Parameters.AddWithValue("@LOCALIZADOR_Tkt", strLocalizadorTkt)
-            Comm.Parameters.AddWithValue("@FECHA_SALIDA", FechaSalida)
-            Comm.Parameters.AddWithValue("@FECHA_LLEGADA", FechaLlegada)
+            Comm.Parameters.AddWithValue("@FECHA_SALIDA", If(FechaSalida = Nothing, DBNull.Value, CObj(FechaSalida)))
+            Comm.Parameters.AddWithValue("@FECHA_LLEGADA", If(FechaLlegada = Nothing, DBNull.Value, CObj(FechaLlegada)))
             Comm.Parameters.AddWithValue("@SERV_CANT", intServCant)
             Comm.Parameters.AddWithValue("@REGISTRO", strRegistro)
             Comm.Parameters.AddWithValue("@LOCALIZADOR_Serv", strLocalizadorServ)
-            Comm.Parameters.AddWithValue("@FECHA_USO", Fecha_Uso)
+            Comm.Parameters.AddWithValue("@FECHA_USO", If(Fecha_Uso = Nothing, DBNull.Value, CObj(Fecha_Uso)))
 
             ' Abrimos la conexión de base de datos
             Comm.Connection.Open()

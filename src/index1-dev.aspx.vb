@@ -268,14 +268,15 @@ Public Class index1
 
         Dim rtaRegisterServ As Integer = 0
 
-        ' These implicit conversions from text to Integer and Date throw on empty or unparsable
-        ' input before anything is registered. Dates are parsed with the current culture.
-        iService = Me.lstRegServxaldo_serviciosID.SelectedValue
-        iAldo = Me.lstRegServxaldo_aldoID.SelectedValue
-        iCantServ = Me.inpRegServxAldo_cantServID.Value
+        ' Empty or unparsable selections, quantity or dates show an alert and nothing is registered.
+        ' Dates are parsed with the current culture.
+        If Not (Integer.TryParse(Me.lstRegServxaldo_serviciosID.SelectedValue, iService) AndAlso Integer.TryParse(Me.lstRegServxaldo_aldoID.SelectedValue, iAldo) AndAlso
+                Integer.TryParse(Me.inpRegServxAldo_cantServID.Value, iCantServ) AndAlso Date.TryParse(Me.inpservxaldo_vigdsdID.Value, dtInitial) AndAlso
+                Date.TryParse(Me.inpservxaldo_vighstID.Value, dtFinal)) Then
+            FillAlerts(1, "Debe elegir aliado y servicio, e ingresar cantidad y fechas de vigencia válidas.", 2)
+            Exit Sub
+        End If
         strObsServ = Me.txtServxAldo_obsvID.Value
-        dtInitial = Me.inpservxaldo_vigdsdID.Value
-        dtFinal = Me.inpservxaldo_vighstID.Value
         strCreated = "TEST"
 
         rtaRegisterServ = objRequest.Registrar_ServiciosxAliado_adm(iService, iAldo, iCantServ, strCreated, dtInitial, dtFinal, strObsServ)

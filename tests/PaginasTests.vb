@@ -55,6 +55,11 @@ Public Class PaginasTests
             "lstRegServxaldo_serviciosID", intServicio, "lstRegServxaldo_aldoID", intAliado, "inpRegServxAldo_cantServID", "4",
             "inpservxaldo_vigdsdID", "2026-01-01", "inpservxaldo_vighstID", "2026-06-30", "txtServxAldo_obsvID", "verano")
         Assert.Contains("Servicio agregado al aliado correctamente", strHtml)
+        For Each strValores As String() In {New String() {"", "2026-06-30"}, New String() {"4", "junio"}}
+            Assert.Contains("alert-danger", Pulsar(Admin, Abrir(Admin), "btn_regServxAldoID",
+                "lstRegServxaldo_serviciosID", intServicio, "lstRegServxaldo_aldoID", intAliado, "inpRegServxAldo_cantServID", strValores(0),
+                "inpservxaldo_vigdsdID", "2026-01-01", "inpservxaldo_vighstID", strValores(1)))
+        Next
 
         strHtml = Pulsar(Admin, strHtml, "btn_consServID", "grpAldo", "chkAldo_aliadoID", "lstAliado_admID", intAliado)
         Assert.Contains(strNombre, Elemento(strHtml, "grv_lstServxAldoID"))

@@ -64,6 +64,10 @@ Public Class RequestTests
         Assert.Equal(2, drPax("Cantidad"))
         Assert.Equal("LOCS", drPax("Localizador_Serv"))
         Assert.Equal(dtDesde.AddDays(1), drPax("Fecha_Uso"))
+
+        Assert.Equal(0, objRequest.Registrar_ServiciosxPax_Aldo(drAsignado("Id_ServxAldo"), "Luis Gómez", 1))
+        drPax = objRequest.ListarServicios_Aldo(intAliado, bitServxPax:=True).Select("Pax = 'Luis Gómez'").Single()
+        Assert.Equal(DBNull.Value, drPax("Fecha_Uso"))
     End Sub
 
     <Fact>
