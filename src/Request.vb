@@ -7,12 +7,9 @@ Public Class Request
 
     Public Function Registrar_Servicios_adm(ByVal strNombre_serv As String, ByVal strRegistro As String, Optional ByVal strDescrp_serv As String = Nothing, Optional ByVal bitActivo As Boolean = False) As Integer
 
-        'Para retornar el servicio del servicio
-        Dim int_ID_Servicio As Integer = 0
         'Para retornar un códgo de error
         Dim Int_error As Integer = 0
 
-        Dim sqlParam As SqlParameter = New SqlParameter()
         'Creamos un Objeto tipo SqlCommand
         '   para alamcenar en él una consulta
         Dim Comm As SqlCommand = New SqlCommand("sp_RegistroServicio")
@@ -38,7 +35,7 @@ Public Class Request
 
             Comm.ExecuteNonQuery()
 
-            int_ID_Servicio = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
+            Int_error = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
 
 
         Catch ex As Exception
@@ -47,7 +44,7 @@ Public Class Request
         End Try
         Comm.Connection.Close()
 
-        Return int_ID_Servicio
+        Return Int_error
     End Function
     Public Function ListarServicios_adm(Optional ByVal idAliado As Integer = 0) As DataTable
         Dim dtr_Result As DataTable = New DataTable
@@ -91,12 +88,9 @@ Public Class Request
     End Function
     Public Function Registrar_ServiciosxAliado_adm(ByVal idServicio As Integer, ByVal idAliado As Integer, ByVal intCantidad As Integer,
                                                    ByVal strRegistro As String, vig_desde As DateTime, vig_hasta As DateTime, Optional ByVal strObservaciones As String = Nothing)
-        'Para retornar el servicio del servicio
-        Dim int_ID_ServicioxAliado As Integer = 0
         'Para retornar un códgo de error
         Dim Int_error As Integer = 0
 
-        Dim sqlParam As SqlParameter = New SqlParameter()
         'Creamos un Objeto tipo SqlCommand
         '   para alamcenar en él una consulta
         Dim Comm As SqlCommand = New SqlCommand("sp_RegistroServicioxAliado_Adm")
@@ -126,7 +120,7 @@ Public Class Request
 
             Comm.ExecuteNonQuery()
 
-            int_ID_ServicioxAliado = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
+            Int_error = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
 
 
         Catch ex As Exception
@@ -135,7 +129,7 @@ Public Class Request
         End Try
         Comm.Connection.Close()
 
-        Return int_ID_ServicioxAliado
+        Return Int_error
     End Function
 #End Region
 
@@ -169,12 +163,9 @@ Public Class Request
                                                  Optional ByVal strEmail As String = Nothing, Optional ByVal strTelefono As String = Nothing, Optional ByVal strTkt As String = Nothing, Optional ByVal strNota As String = Nothing,
                                                  Optional ByVal strLocalizadorTkt As String = Nothing, Optional ByVal FechaSalida As Date = Nothing, Optional ByVal FechaLlegada As Date = Nothing,
                                                  Optional ByVal strRegistro As String = Nothing, Optional ByVal Fecha_Uso As Date = Nothing, Optional ByVal strLocalizadorServ As String = Nothing) As Integer
-        'Para retornar el servicio del servicio
-        Dim int_ID_ServicioxAliado As Integer = 0
         'Para retornar un códgo de error
         Dim Int_error As Integer = 0
 
-        Dim sqlParam As SqlParameter = New SqlParameter()
         'Creamos un Objeto tipo SqlCommand
         '   para alamcenar en él una consulta
         Dim Comm As SqlCommand = New SqlCommand("sp_RegistroServicioxPax_Aldo")
@@ -211,7 +202,7 @@ Public Class Request
 
             Comm.ExecuteNonQuery()
 
-            int_ID_ServicioxAliado = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
+            Int_error = CType(Comm.Parameters("@INT_ERROR").Value, Integer)
 
 
         Catch ex As Exception
@@ -220,7 +211,7 @@ Public Class Request
         End Try
         Comm.Connection.Close()
 
-        Return int_ID_ServicioxAliado
+        Return Int_error
     End Function
 
 #End Region
