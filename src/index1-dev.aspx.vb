@@ -203,16 +203,16 @@ Public Class index1
         Dim strCreated As String
         Dim strNameServ As String
         Dim strObsServ As String
-        Dim intState As Boolean
-        intState = False
+        Dim bitState As Boolean
+        bitState = False
         strNameServ = Me.inpRegServ_servicioNombID.Value
         strObsServ = Me.inpRegServ_observacionesID.Value
         strCreated = "TEST"
 
         If Me.chkRegServ_activoID.Checked Then
-            intState = True
+            bitState = True
         Else
-            intState = False
+            bitState = False
         End If
 
 
@@ -220,7 +220,7 @@ Public Class index1
         If Me.inpRegServ_servicioNombID.Value Is Nothing Or Me.inpRegServ_servicioNombID.Value = "" Then
             FillAlerts(1, "Debe ingresar un servicio.", 1)
         Else
-            Rslt = objRequest.Registrar_Servicios_adm(strNameServ, strCreated, strObsServ, intState)
+            Rslt = objRequest.Registrar_Servicios_adm(strNameServ, strCreated, strObsServ, bitState)
             ' Only 0 counts as success; any other return value shows the error alert.
             If Rslt = 0 Then
                 FillAlerts(4, "Servicio agregado correctamente", 1)
